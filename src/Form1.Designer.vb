@@ -715,7 +715,6 @@ Partial Class Form1
         '
         Me.gpsserialport.PortName = "COM3"
         Me.gpsserialport.ReadBufferSize = 1024
-        Me.gpsserialport.ReceivedBytesThreshold = 128
         '
         'gpstimer
         '
