@@ -179,6 +179,7 @@ Partial Public Class Form1
         ' makes the Timer.Interval setter throw.
         Timer1.Interval = beacontime * 60 * 1000
         Timer1.Start()
+        timeouttimer.Interval = timeout * 60 * 1000
 
     End Sub
 
@@ -955,8 +956,8 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Fires once per arming. With the designer interval of 600000 ms, a key held for 10 minutes is
-    ''' released.
+    ''' Fires once per arming. Its interval is the transmit timeout in minutes, set by Load and
+    ''' Options, so a key held that long is released.
     ''' </summary>
     Private Sub timeouttimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timeouttimer.Tick
         timeouttimer.Stop()

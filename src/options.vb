@@ -25,7 +25,7 @@ Public Class options
             If timeouttimer.Text >= 1 And timeouttimer.Text <= 60 Then
                 Form1.timeout = timeouttimer.Text
 
-                Form1.Timer1.Interval = Form1.timeout * 60 * 1000
+                Form1.timeouttimer.Interval = Form1.timeout * 60 * 1000
 
             End If
         Catch ex As Exception
