@@ -344,7 +344,7 @@ Module FormatTrunk
                     TrunkBusyIndicator = True
                 Else : TrunkBusyIndicator = False
                 End If
-                TransFlags = MessagePkt(1) And 1
+                TransFlags = MessagePkt(2) And 1
                 If TransFlags = 1 Then
                     TrunkTransmitIndicator = True
                 Else : TrunkTransmitIndicator = False
