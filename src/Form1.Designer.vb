@@ -61,6 +61,9 @@ Partial Class Form1
         Me.pttbox = New System.Windows.Forms.GroupBox
         Me.rfpower = New System.Windows.Forms.Button
         Me.NotifyIcon1 = New System.Windows.Forms.NotifyIcon(Me.components)
+        'Mono's NotifyIcon leaves itself out of the container it is given; without this the form's
+        'Dispose misses it, and its finalizer hangs the program's exit when a system tray is present.
+        Me.components.Add(Me.NotifyIcon1)
         Me.gpsbox = New System.Windows.Forms.GroupBox
         Me.btn9600 = New System.Windows.Forms.RadioButton
         Me.btn4800 = New System.Windows.Forms.RadioButton

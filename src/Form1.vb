@@ -989,7 +989,9 @@ Partial Public Class Form1
 
         'read the buffer to get latest data
         If gpsenabled Then
-            tmpstr = gpsserialport.ReadExisting
+            ' Mono's ReadExisting waits for data when none has arrived, so read only what is there.
+            tmpstr = ""
+            If gpsserialport.BytesToRead > 0 Then tmpstr = gpsserialport.ReadExisting
             tmpstr2 = tmpstr.Split("$") 'make array to hold the individual strings
             counter = 0
             len = 0  'initialise the length of the array of the strings

@@ -13,6 +13,17 @@ Public Class PortTests
                     Assert.True(form.gpsserialport.IsOpen)
                     gps.Write(FixedPosition)
                     Assert.True(WaitUntil(Function() form.latitude.Text <> "", 3000))
+
+                    ' Ticks with nothing new to read leave the window free.
+                    Dim later As New Thread(Sub()
+                                                Thread.Sleep(3000)
+                                                gps.Write(FixedPosition)
+                                            End Sub)
+                    later.Start()
+                    Dim clock As Stopwatch = Stopwatch.StartNew()
+                    Pump(1500)
+                    Assert.InRange(clock.ElapsedMilliseconds, 0, 2500)
+                    later.Join()
                 End Using
                 Assert.Equal(" 48° 7' 2"" N", form.latitude.Text)
                 Assert.Equal(" 11° 31' 0"" E", form.longitude.Text)

@@ -60,12 +60,7 @@ Friend Module Ui
         Return MyProject.Forms.Form1
     End Function
 
-    ''' <summary>
-    ''' Disposes the forms' default instances. Mono's NotifyIcon leaves itself out of the container it
-    ''' is given, so the form's Dispose misses it; left to its finalizer, it hangs the test host.
-    ''' </summary>
     Public Sub DisposeForms()
-        If MyProject.Forms.m_Form1 IsNot Nothing Then MyProject.Forms.m_Form1.NotifyIcon1.Dispose()
         MyProject.Forms.Form1 = Nothing
         MyProject.Forms.options = Nothing
     End Sub
