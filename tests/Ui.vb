@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports System.Runtime.InteropServices
-
 ''' <summary>
 ''' Runs each test's body on one thread that makes the forms and pumps their messages, as the
 ''' program's UI thread does; the forms' default instances (My.Forms) belong to that thread.
@@ -122,6 +119,10 @@ Friend Module Ui
     Private Function dup2(ByVal fd As Integer, ByVal fd2 As Integer) As Integer
     End Function
 
+    <DllImport("libc", SetLastError:=True)>
+    Private Function close(ByVal fd As Integer) As Integer
+    End Function
+
     ''' <summary>
     ''' What the stand-ins (radio driver, speech) write to standard error while body runs: the
     ''' messages the radio got, the text handed to espeak-ng.
@@ -135,6 +136,7 @@ Friend Module Ui
                 body()
             Finally
                 dup2(saved, 2)
+                close(saved)
             End Try
         End Using
         Dim text As String = File.ReadAllText(path)
