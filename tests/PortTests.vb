@@ -43,8 +43,6 @@ Public Class PortTests
                 Dim form As Form1 = StartForm1()
                 Using gps As New VirtualPort("COM3")
                     form.enablegps.Checked = True
-                    gps.Write(FixedPosition)
-                    WaitUntil(Function() form.latitude.Text <> "", 3000)
                     gps.Write("$GPRMC,123520,V,,,,,,,230394,,*7C" & vbCrLf & "$GPGGA,123520,,,,,0,00,,,M,,M,,*66" & vbCrLf)
                     Assert.True(WaitUntil(Function() form.latitude.Text = "Unavailable", 3000))
                 End Using

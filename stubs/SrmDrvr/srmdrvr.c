@@ -11,7 +11,6 @@
  */
 #include <stdio.h>
 #include <stdlib.h>
-#include <string.h>
 
 #define MSG_SIZE 256 /* IncomingHandler copies 256 bytes from every message it is handed */
 

@@ -17,22 +17,22 @@ Public Class VuMeter
     End Sub
 
     Public Property AnalogMeter As Boolean
-    Public Property DialBackground As Color = SystemColors.Control
+    Public Property DialBackground As Color
     Public Property DialTextNegative As Color
     Public Property DialTextPositive As Color
     Public Property DialTextZero As Color
-    Public Property Led1ColorOff As Color = Color.DarkGreen
-    Public Property Led1ColorOn As Color = Color.LimeGreen
-    Public Property Led1Count As Integer = 6
-    Public Property Led2ColorOff As Color = Color.Olive
-    Public Property Led2ColorOn As Color = Color.Yellow
-    Public Property Led2Count As Integer = 6
-    Public Property Led3ColorOff As Color = Color.Maroon
-    Public Property Led3ColorOn As Color = Color.Red
-    Public Property Led3Count As Integer = 4
-    Public Property LedSize As Size = New Size(6, 14)
-    Public Property LedSpace As Integer = 3
-    Public Property LevelMax As Integer = 20
+    Public Property Led1ColorOff As Color
+    Public Property Led1ColorOn As Color
+    Public Property Led1Count As Integer
+    Public Property Led2ColorOff As Color
+    Public Property Led2ColorOn As Color
+    Public Property Led2Count As Integer
+    Public Property Led3ColorOff As Color
+    Public Property Led3ColorOn As Color
+    Public Property Led3Count As Integer
+    Public Property LedSize As Size
+    Public Property LedSpace As Integer
+    Public Property LevelMax As Integer
     Public Property MeterScale As MeterScale
     Public Property NeedleColor As Color
     Public Property PeakHold As Boolean
@@ -44,7 +44,7 @@ Public Class VuMeter
     Public Property TextInDial As String()
     Public Property UseLedLight As Boolean
     Public Property VerticalBar As Boolean
-    Public Property VuText As String = ""
+    Public Property VuText As String
 
     Public Property Level As Integer
         Get
