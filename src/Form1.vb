@@ -69,6 +69,14 @@ Partial Public Class Form1
 
 
     Private proc As New Process
+
+    ' Mono raises Load again when it re-creates the window (ShowInTaskbar); Windows raises it once,
+    ' so Form1_Load is unhooked after the first. The base call still lists the form as open.
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        MyBase.OnLoad(e)
+        RemoveHandler Load, AddressOf Form1_Load
+    End Sub
+
     Private Sub Form1_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         quit()
 

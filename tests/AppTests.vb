@@ -19,22 +19,36 @@ Public Class AppTests
 
     <Fact>
     Public Sub MinimisingHidesFromTheTaskbarAndTheTrayIconRestores()
-        ' Minimising needs a window manager; icewm is one with a system tray.
-        Dim windowManager As Process = Process.Start("icewm")
+        ' Minimising needs a window manager; jwm is one with a system tray.
+        Dim windowManager As Process = Process.Start("jwm")
         Run(Sub()
                 Pump(1000)
                 Dim form As Form1 = StartForm1()
-                form.WindowState = FormWindowState.Minimized
-                Assert.True(WaitUntil(Function() Not form.ShowInTaskbar))
+                Using cable As New VirtualPort("COM9")
+                    form.senddatacheck.Checked = True
+                    form.setoutputcom.PerformClick()
+                    Assert.True(form.ShowInTaskbar)
+                    form.WindowState = FormWindowState.Minimized
+                    Assert.True(WaitUntil(Function() Not form.ShowInTaskbar))
+                    Assert.True(WaitUntil(Function() form.WindowState = FormWindowState.Minimized))
 
-                ' Under Mono, ShowInTaskbar changed while minimised makes the window anew in the normal
-                ' state, so the restore is tried on a window minimised after leaving the taskbar.
-                form = StartForm1()
-                form.ShowInTaskbar = False
-                form.WindowState = FormWindowState.Minimized
-                Assert.True(WaitUntil(Function() form.WindowState = FormWindowState.Minimized))
-                Raise(form.NotifyIcon1, "OnDoubleClick", EventArgs.Empty)
-                Assert.True(WaitUntil(Function() form.WindowState = FormWindowState.Normal))
+                    Dim message As String = Nothing
+                    Dim radio As String
+                    Using watch As IDisposable = WhenModal(Sub(box) message = MessageText(box))
+                        radio = StandardErrorOf(Sub()
+                                                    Raise(form.NotifyIcon1, "OnDoubleClick", EventArgs.Empty)
+                                                    Assert.True(WaitUntil(Function() form.WindowState = FormWindowState.Normal))
+                                                    Pump(500)
+                                                End Sub)
+                    End Using
+                    Assert.Null(message)
+                    Assert.DoesNotContain("link up", radio)
+                    Assert.True(form.senddatacheck.Checked)
+                    Assert.True(form.outputserialport.IsOpen)
+                    ' Still one of the program's open forms, so Exit closes it.
+                    Assert.Contains(form, Application.OpenForms.Cast(Of Form)())
+                    form.outputserialport.Close()
+                End Using
             End Sub)
         windowManager.Kill()
     End Sub

@@ -78,9 +78,9 @@ Friend Module Ui
 
     ''' <summary>
     ''' Hands the next modal form (a dialog or a message box) to answer from inside its own loop,
-    ''' then closes it if answer left it open.
+    ''' then closes it if answer left it open. Disposing the returned timer stops the watch.
     ''' </summary>
-    Public Sub WhenModal(ByVal answer As Action(Of Form))
+    Public Function WhenModal(ByVal answer As Action(Of Form)) As IDisposable
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler timer.Tick,
             Sub()
@@ -91,7 +91,8 @@ Friend Module Ui
                 If dialog.Visible Then dialog.Close()
             End Sub
         timer.Start()
-    End Sub
+        Return timer
+    End Function
 
     ''' <summary>The text of a message box (Mono's message box form keeps it in msgbox_text).</summary>
     Public Function MessageText(ByVal box As Form) As String
