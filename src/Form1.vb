@@ -997,9 +997,10 @@ Partial Public Class Form1
 
         'read the buffer to get latest data
         If gpsenabled Then
-            ' Mono's ReadExisting waits for data when none has arrived, so read only what is there.
+            ' Mono's ReadExisting waits for data when none has arrived, and BytesToRead throws on a
+            ' closed port (an Options GPS port that failed to open), so read only what an open port has.
             tmpstr = ""
-            If gpsserialport.BytesToRead > 0 Then tmpstr = gpsserialport.ReadExisting
+            If gpsserialport.IsOpen AndAlso gpsserialport.BytesToRead > 0 Then tmpstr = gpsserialport.ReadExisting
             tmpstr2 = tmpstr.Split("$") 'make array to hold the individual strings
             counter = 0
             len = 0  'initialise the length of the array of the strings

@@ -119,6 +119,27 @@ Public Class SpeechAndOptionsTests
     End Sub
 
     <Fact>
+    Public Sub OptionsWithAGpsPortThatCannotOpenLeaveTheGpsTicksRunning()
+        Run(Sub()
+                Dim form As Form1 = StartForm1()
+                Using gps As New VirtualPort("COM3")
+                    form.enablegps.Checked = True
+                    gps.Write(PortTests.FixedPosition)
+                    Assert.True(WaitUntil(Function() form.latitude.Text <> "", 3000))
+                End Using
+                OpenOptions(form, Sub(o)
+                                      o.gpscomtxt.Text = "4"
+                                      o.OK_Button.PerformClick()
+                                  End Sub)
+                Assert.True(Form1.gpsenabled)
+                Assert.False(form.gpsserialport.IsOpen)
+                Pump(2500)
+                Assert.True(form.Visible)
+                Assert.Equal(" 48° 7' 2"" N", form.latitude.Text)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub OptionsKeepTheOldTimesForValuesOutOfRangeOrNotNumbers()
         Run(Sub()
                 Dim form As Form1 = StartForm1()
