@@ -38,6 +38,7 @@ Public Class AppTests
                         radio = StandardErrorOf(Sub()
                                                     Raise(form.NotifyIcon1, "OnDoubleClick", EventArgs.Empty)
                                                     Assert.True(WaitUntil(Function() form.WindowState = FormWindowState.Normal))
+                                                    ' Mono makes the window anew after the restore; a second Load would come here.
                                                     Pump(500)
                                                 End Sub)
                     End Using
