@@ -1112,8 +1112,8 @@ Partial Public Class Form1
         For counter = 0 To ffsklen - 1
             resp(3 + counter) = Asc(Mid(options.ffsktext.Text, counter + 1, 1))
         Next
-        msgPtr = Runtime.InteropServices.Marshal.AllocHGlobal(30)
-        Runtime.InteropServices.Marshal.Copy(resp, 0, msgPtr, resp(0))
+        msgPtr = Runtime.InteropServices.Marshal.AllocHGlobal(resp.Length)
+        Runtime.InteropServices.Marshal.Copy(resp, 0, msgPtr, resp.Length)
         result = SENDRADIOMESSAGE(msgPtr)
         Runtime.InteropServices.Marshal.FreeHGlobal(msgPtr)
         If result = 1 Then

@@ -7,7 +7,9 @@ Public Class SpeechAndOptionsTests
                 Dim form As Form1 = StartForm1()
                 Form1.beacontext = "base one"
                 MyProject.Forms.options.ffskenabled.Checked = True
-                MyProject.Forms.options.ffsktext.Text = "ID42"
+                ' Longer than the box takes when typed, as a saved setting can be.
+                Dim ffsk As String = "UNIT 42 CALLING BASE ONE FROM THE NORTH ROAD"
+                MyProject.Forms.options.ffsktext.Text = ffsk
                 Dim output As String
                 Using gps As New VirtualPort("COM3")
                     form.enablegps.Checked = True
@@ -25,7 +27,7 @@ Public Class SpeechAndOptionsTests
                 Assert.Contains("espeak-ng: I am located at latitude 48 degrees, 7 minutes, 2 seconds, North , Longitude 11 degrees, 31 minutes, 0 seconds, East. " &
                                 "The time is 12 35 and 19 seconds. I am at 1789 feet above sea level. I am travelling at 25 miles per hour. " &
                                 "My heading is 084.4 degrees. I can see 8 navigation satellites.  base one", output)
-                Assert.Contains("FFSK data ""ID42""", output)
+                Assert.Contains("got " & (3 + ffsk.Length).ToString("X2") & " 00 C2 " & String.Concat(ffsk.Select(Function(c) AscW(c).ToString("X2") & " ")) & "00" & vbLf, output)
                 Assert.True(output.IndexOf("got 03 00 BB 00") > output.IndexOf("FFSK data"))
                 Assert.False(form.txlabel.Enabled)
                 Assert.False(form.ffsklabel.Enabled)
