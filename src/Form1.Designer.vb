@@ -711,7 +711,7 @@ Partial Class Form1
         '
         'timeouttimer
         '
-        Me.timeouttimer.Enabled = True
+        Me.timeouttimer.Enabled = False
         Me.timeouttimer.Interval = 600000
         '
         'gpsserialport

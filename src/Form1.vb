@@ -372,6 +372,7 @@ Partial Public Class Form1
 
         nobeacon = False
         If beaconlbl.Enabled = False Then
+            timeouttimer.Stop()
             resp(0) = 3
             resp(2) = &HBB
             resp(3) = 0

@@ -53,6 +53,20 @@ Public Class RadioTests
                 PressPtt(form)
                 Assert.True(form.txlabel.Enabled)
                 Assert.True(WaitUntil(Function() Not form.txlabel.Enabled, 3000))
+
+                ' Each key arms a full interval: none runs from the start, and a release disarms it.
+                form = StartForm1()
+                form.timeouttimer.Interval = 1000
+                Pump(500)
+                PressPtt(form)
+                Pump(750)
+                Assert.True(form.txlabel.Enabled)
+                ReleasePtt(form)
+                Pump(50)
+                PressPtt(form)
+                Pump(500)
+                Assert.True(form.txlabel.Enabled)
+                Assert.True(WaitUntil(Function() Not form.txlabel.Enabled, 3000))
             End Sub)
     End Sub
 
