@@ -721,6 +721,12 @@ Partial Public Class Form1
     ''' happens unless passing is enabled.
     ''' </summary>
     Private Sub outputserialport_PinChanged(ByVal sender As Object, ByVal e As System.IO.Ports.SerialPinChangedEventArgs) Handles outputserialport.PinChanged
+        ' The port raises PinChanged on a worker thread; the form's controls and timers are used on
+        ' the form's own thread.
+        If InvokeRequired Then
+            BeginInvoke(New System.IO.Ports.SerialPinChangedEventHandler(AddressOf outputserialport_PinChanged), sender, e)
+            Return
+        End If
 
         If senddatacheck.Checked = True Then
             If ctsbutton.Checked = True Then
