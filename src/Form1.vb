@@ -420,7 +420,7 @@ Partial Public Class Form1
             msg1 = Convert.ToString(rxbyte(4), 2).PadLeft(8, "0"c)
             msg2 = Convert.ToString(rxbyte(5), 2).PadLeft(8, "0"c)
             len = rxbyte(6)
-            msg3 = Hex(rxbyte(7)) & Hex(rxbyte(8))
+            msg3 = rxbyte(7).ToString("X2") & rxbyte(8).ToString("X2")
             ' The meter's LevelMax is 20. A raw level of 42 gives 12, and anything at or below 30
             ' shows 0.
             len = len - 30
