@@ -102,6 +102,7 @@ Module FormatTrunk
 
         ElseIf MsgParams.MessageFormat = "MD" Then                      ' MODEM DATA
             Length = MsgParams.Message.Length
+            If Length > 250 Then Length = 250
             Buffer(0) = CByte(Length + 5)
             Buffer(1) = CByte(CMD_SRM9000_SERIAL)
             Buffer(2) = CByte(CMD_SEND_DATA_MSG)
@@ -149,7 +150,7 @@ Module FormatTrunk
                 Else : NewIBI = ((MSB * 256) + LSB - OwnIBI + 20)
                 End If
                 Count = MessagePkt(5)
-                Num = MessagePkt(6) + Count
+                Num = MessagePkt(6 + Count)
 
 
                 MsgParams.Destination = CStr(NewIBI)
@@ -309,9 +310,9 @@ Module FormatTrunk
                 OwnHighestIdent = (MessagePkt(7) * 256) + MessagePkt(8)
                 OwnGrpPrefix = MessagePkt(13)
                 OwnGrpIdent = (MessagePkt(14) * 256) + MessagePkt(15)
-                OwnGBI = ((MessagePkt(8) Mod 128) * 256) + MessagePkt(9)
-                OwnGrpFleetSize = MessagePkt(8) >> 7
-                OwnGrpHighestIdent = (MessagePkt(10) * 256) + MessagePkt(11)
+                OwnGBI = ((MessagePkt(9) Mod 128) * 256) + MessagePkt(10)
+                OwnGrpFleetSize = MessagePkt(9) >> 7
+                OwnGrpHighestIdent = (MessagePkt(11) * 256) + MessagePkt(12)
 
                 If OwnFleetSize > 0 Then
                     FleetSize = "Large"

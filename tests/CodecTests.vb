@@ -30,6 +30,9 @@ Public Class CodecTests
         OwnIBI = 1000
         Assert.Equal(New Byte() {8, &H82, 5, 4, 26, 0, &HB7, AscW("H"c), AscW("I"c)}, Head(SerialTxTrunkFormat(Message("DM", "250", text:="HI")), 9))
         Assert.Equal(New Byte() {6, &H80, 5, 1, &H90 + 5, 0, 3}, Head(SerialTxTrunkFormat(Message("PR", "905")), 7))
+        Dim modem As Byte() = SerialTxTrunkFormat(Message("MD", "250", text:=New String("A"c, 300)))
+        Assert.Equal(New Byte() {255, 0, &HB3, 4, 26, 2, AscW("A"c)}, Head(modem, 7))
+        Assert.Equal(AscW("A"c), modem(255))
     End Sub
 
     <Fact>
@@ -70,7 +73,7 @@ Public Class CodecTests
 
     <Fact>
     Public Sub TrunkNumberingInfoSetsTheRadiosOwnParameters()
-        Dim info As TXMESSAGEPARAMETERS = SerialRxTrunkFormat({15, &HB1, 7, 1, 2, &H83, 4, 0, 9, 0, 0, 0, 0, 2, 0, 6})
+        Dim info As TXMESSAGEPARAMETERS = SerialRxTrunkFormat({15, &HB1, 7, 1, 2, &H83, 4, 0, 9, &H81, 2, 0, 40, 2, 0, 6})
         Assert.Equal(7, OwnPrefix)
         Assert.Equal(258, OwnIdent)
         Assert.Equal(3 * 256 + 4, OwnIBI)
@@ -78,6 +81,9 @@ Public Class CodecTests
         Assert.Equal(9, OwnHighestIdent)
         Assert.Equal(2, OwnGrpPrefix)
         Assert.Equal(6, OwnGrpIdent)
+        Assert.Equal(1 * 256 + 2, OwnGBI)
+        Assert.Equal(LARGE_FLEET, OwnGrpFleetSize)
+        Assert.Equal(40, OwnGrpHighestIdent)
         Assert.Equal("Dispatcher: 7/258  IBI: 772  FleetSize: Large", info.Message)
     End Sub
 
