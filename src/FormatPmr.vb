@@ -37,6 +37,7 @@ Module FormatPmr
         ElseIf MsgParams.MessageFormat = "DM" Then
             Buffer(5) = &H2                         'Message Format
             Length = MsgParams.Message.Length
+            If Length > 250 Then Length = 250
             MyEncoder.GetBytes(MsgParams.Message, 0, Length, Buffer, 6)
             Buffer(0) = CByte(Length + 5)           'Length of Pkt (Bytes)
         ElseIf MsgParams.MessageFormat = "PR" Then
@@ -47,6 +48,7 @@ Module FormatPmr
         Else
             Buffer(5) = &H2
             Length = MsgParams.Message.Length
+            If Length > 250 Then Length = 250
             MyEncoder.GetBytes(MsgParams.Message, 0, Length, Buffer, 6)
             Buffer(0) = CByte(Length + 5)
         End If

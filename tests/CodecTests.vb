@@ -13,6 +13,7 @@ Public Class CodecTests
         Assert.Equal(New Byte() {6, 0, &HB3, 1, &H2C, &HA, 5}, Head(SerialTxPmrFormat(Message("STA", "300", "5")), 7))
         Assert.Equal(New Byte() {7, 0, &HB3, 0, 10, 2, AscW("H"c), AscW("I"c)}, Head(SerialTxPmrFormat(Message("DM", "10", text:="HI")), 8))
         Assert.Equal(New Byte() {7, 0, &HB3, 0, 10, 8, &HFF, &HFF}, Head(SerialTxPmrFormat(Message("PR", "10")), 8))
+        Assert.Equal(255, SerialTxPmrFormat(Message("DM", "10", text:=New String("A"c, 300)))(0))
     End Sub
 
     <Fact>
