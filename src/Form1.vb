@@ -902,7 +902,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub ToolsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolsToolStripMenuItem.Click
+    Private Sub OptionsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsToolStripMenuItem.Click
         options.ShowDialog()
         SaveSetting("SRM9000", "main", "speechenabled", CStr(speechenabled))
         SaveSetting("SRM9000", "main", "beacontime", CStr(beacontime))

@@ -83,7 +83,7 @@ Public Class SpeechAndOptionsTests
                                           o.timeouttimer.Text, o.totenable.Checked, o.gpscomtxt.Text, o.ffskenabled.Checked, o.ffsktext.Text)
                       answer(o)
                   End Sub)
-        form.ToolsToolStripMenuItem.PerformClick()
+        form.OptionsToolStripMenuItem.PerformClick()
         Return shown
     End Function
 
