@@ -324,7 +324,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pttbutton.MouseDown
+    Private Sub pttbutton_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pttbutton.MouseDown
 
         PTTDOWN()
 
@@ -389,7 +389,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub Button2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pttbutton.MouseUp
+    Private Sub pttbutton_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pttbutton.MouseUp
 
 
         PTTUP()
@@ -948,7 +948,7 @@ Partial Public Class Form1
     ''' Also runs when speech is cancelled. The beacon light must go off before PTTUP, or the
     ''' release would be skipped.
     ''' </summary>
-    Public Sub synth_SpeakCompleted(ByVal sender As Object, ByVal e As System.Speech.Synthesis.SpeakCompletedEventArgs) Handles spvoice.SpeakCompleted
+    Public Sub spvoice_SpeakCompleted(ByVal sender As Object, ByVal e As System.Speech.Synthesis.SpeakCompletedEventArgs) Handles spvoice.SpeakCompleted
         beaconlbl.Enabled = False
         ' FFSK is sent while still keyed, before the release below, and never while the external
         ' line holds the key.

@@ -71,7 +71,7 @@ Public Class options
 
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles beacontext.TextChanged
+    Private Sub beacontext_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles beacontext.TextChanged
 
     End Sub
 
@@ -79,7 +79,7 @@ Public Class options
 
     End Sub
 
-    Private Sub TabPage1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles gpstab.Click
+    Private Sub gpstab_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles gpstab.Click
 
     End Sub
 End Class
