@@ -28,7 +28,7 @@ Partial Class options
         Me.optionstab = New System.Windows.Forms.TabControl
         Me.radiotab = New System.Windows.Forms.TabPage
         Me.totenable = New System.Windows.Forms.CheckBox
-        Me.timeouttimer = New System.Windows.Forms.TextBox
+        Me.timeouttime = New System.Windows.Forms.TextBox
         Me.Label23 = New System.Windows.Forms.Label
         Me.speechtab = New System.Windows.Forms.TabPage
         Me.Label3 = New System.Windows.Forms.Label
@@ -104,7 +104,7 @@ Partial Class options
         '
         Me.radiotab.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.radiotab.Controls.Add(Me.totenable)
-        Me.radiotab.Controls.Add(Me.timeouttimer)
+        Me.radiotab.Controls.Add(Me.timeouttime)
         Me.radiotab.Controls.Add(Me.Label23)
         Me.radiotab.Location = New System.Drawing.Point(4, 25)
         Me.radiotab.Name = "radiotab"
@@ -124,12 +124,12 @@ Partial Class options
         Me.totenable.Text = "Enable"
         Me.totenable.UseVisualStyleBackColor = True
         '
-        'timeouttimer
+        'timeouttime
         '
-        Me.timeouttimer.Location = New System.Drawing.Point(88, 5)
-        Me.timeouttimer.Name = "timeouttimer"
-        Me.timeouttimer.Size = New System.Drawing.Size(49, 20)
-        Me.timeouttimer.TabIndex = 1
+        Me.timeouttime.Location = New System.Drawing.Point(88, 5)
+        Me.timeouttime.Name = "timeouttime"
+        Me.timeouttime.Size = New System.Drawing.Size(49, 20)
+        Me.timeouttime.TabIndex = 1
         '
         'Label23
         '
@@ -335,7 +335,7 @@ Partial Class options
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents beacontext As System.Windows.Forms.TextBox
     Friend WithEvents totenable As System.Windows.Forms.CheckBox
-    Friend WithEvents timeouttimer As System.Windows.Forms.TextBox
+    Friend WithEvents timeouttime As System.Windows.Forms.TextBox
     Friend WithEvents Label23 As System.Windows.Forms.Label
     Friend WithEvents gpstab As System.Windows.Forms.TabPage
     Friend WithEvents Label4 As System.Windows.Forms.Label

@@ -22,8 +22,8 @@ Public Class options
 
         End Try
         Try
-            If timeouttimer.Text >= 1 And timeouttimer.Text <= 60 Then
-                Form1.timeout = timeouttimer.Text
+            If timeouttime.Text >= 1 And timeouttime.Text <= 60 Then
+                Form1.timeout = timeouttime.Text
 
                 Form1.timeouttimer.Interval = Form1.timeout * 60 * 1000
 
@@ -61,7 +61,7 @@ Public Class options
         beacontime.Text = Form1.beacontime
         pttactive.Checked = Form1.pttactive
         beacontext.Text = Form1.beacontext
-        timeouttimer.Text = Form1.timeout
+        timeouttime.Text = Form1.timeout
         totenable.Checked = Form1.timeoutenabled
         gpscomtxt.Text = Form1.gpscomport
 

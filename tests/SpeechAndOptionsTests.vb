@@ -80,7 +80,7 @@ Public Class SpeechAndOptionsTests
         WhenModal(Sub(dialog)
                       Dim o As options = DirectCast(dialog, options)
                       shown = String.Join(",", o.speechenable.Checked, o.beacontime.Text, o.pttactive.Checked, o.beacontext.Text,
-                                          o.timeouttimer.Text, o.totenable.Checked, o.gpscomtxt.Text, o.ffskenabled.Checked, o.ffsktext.Text)
+                                          o.timeouttime.Text, o.totenable.Checked, o.gpscomtxt.Text, o.ffskenabled.Checked, o.ffsktext.Text)
                       answer(o)
                   End Sub)
         form.OptionsToolStripMenuItem.PerformClick()
@@ -98,7 +98,7 @@ Public Class SpeechAndOptionsTests
                             o.beacontime.Text = "5"
                             o.pttactive.Checked = True
                             o.beacontext.Text = "base one"
-                            o.timeouttimer.Text = "2"
+                            o.timeouttime.Text = "2"
                             o.totenable.Checked = False
                             o.gpscomtxt.Text = "4"
                             o.ffskenabled.Checked = True
@@ -148,7 +148,7 @@ Public Class SpeechAndOptionsTests
                 For Each entry As String() In {New String() {"0", "61"}, New String() {"61", "0"}, New String() {"five", "two"}}
                     OpenOptions(form, Sub(o)
                                           o.beacontime.Text = entry(0)
-                                          o.timeouttimer.Text = entry(1)
+                                          o.timeouttime.Text = entry(1)
                                           o.OK_Button.PerformClick()
                                       End Sub)
                     Assert.Equal(3, Form1.beacontime)
@@ -167,7 +167,7 @@ Public Class SpeechAndOptionsTests
                                       o.speechenable.Checked = True
                                       o.beacontime.Text = "5"
                                       o.beacontext.Text = "base one"
-                                      o.timeouttimer.Text = "2"
+                                      o.timeouttime.Text = "2"
                                       o.Cancel_Button.PerformClick()
                                   End Sub)
                 Assert.False(Form1.speechenabled)
