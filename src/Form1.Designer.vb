@@ -76,7 +76,7 @@ Partial Class Form1
         Me.gpsstatus = New System.Windows.Forms.Label
         Me.GPSgroupbox = New System.Windows.Forms.GroupBox
         Me.satslbl = New System.Windows.Forms.Label
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.speakbtn = New System.Windows.Forms.Button
         Me.Label9 = New System.Windows.Forms.Label
         Me.heading = New System.Windows.Forms.TextBox
         Me.Label8 = New System.Windows.Forms.Label
@@ -86,7 +86,7 @@ Partial Class Form1
         Me.Label6 = New System.Windows.Forms.Label
         Me.altitudebox = New System.Windows.Forms.TextBox
         Me.satmeter = New VU_MeterLibrary.VuMeter
-        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+        Me.beacontimer = New System.Windows.Forms.Timer(Me.components)
         Me.beaconlbl = New System.Windows.Forms.Label
         Me.timeouttimer = New System.Windows.Forms.Timer(Me.components)
         Me.gpsserialport = New System.IO.Ports.SerialPort(Me.components)
@@ -550,7 +550,7 @@ Partial Class Form1
         'GPSgroupbox
         '
         Me.GPSgroupbox.Controls.Add(Me.satslbl)
-        Me.GPSgroupbox.Controls.Add(Me.Button1)
+        Me.GPSgroupbox.Controls.Add(Me.speakbtn)
         Me.GPSgroupbox.Controls.Add(Me.Label9)
         Me.GPSgroupbox.Controls.Add(Me.heading)
         Me.GPSgroupbox.Controls.Add(Me.Label8)
@@ -581,14 +581,14 @@ Partial Class Form1
         Me.satslbl.Size = New System.Drawing.Size(0, 13)
         Me.satslbl.TabIndex = 53
         '
-        'Button1
+        'speakbtn
         '
-        Me.Button1.Location = New System.Drawing.Point(369, 102)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(75, 23)
-        Me.Button1.TabIndex = 52
-        Me.Button1.Text = "Speak Now"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.speakbtn.Location = New System.Drawing.Point(369, 102)
+        Me.speakbtn.Name = "speakbtn"
+        Me.speakbtn.Size = New System.Drawing.Size(75, 23)
+        Me.speakbtn.TabIndex = 52
+        Me.speakbtn.Text = "Speak Now"
+        Me.speakbtn.UseVisualStyleBackColor = True
         '
         'Label9
         '
@@ -695,9 +695,9 @@ Partial Class Form1
         Me.satmeter.VerticalBar = False
         Me.satmeter.VuText = "Satellites"
         '
-        'Timer1
+        'beacontimer
         '
-        Me.Timer1.Interval = 10000
+        Me.beacontimer.Interval = 10000
         '
         'beaconlbl
         '
@@ -846,11 +846,11 @@ Partial Class Form1
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents heading As System.Windows.Forms.TextBox
     Friend WithEvents satmeter As VU_MeterLibrary.VuMeter
-    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents beacontimer As System.Windows.Forms.Timer
     Friend WithEvents ToolsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents beaconlbl As System.Windows.Forms.Label
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents speakbtn As System.Windows.Forms.Button
     Friend WithEvents satslbl As System.Windows.Forms.Label
     Friend WithEvents timeouttimer As System.Windows.Forms.Timer
     Friend WithEvents gpsserialport As System.IO.Ports.SerialPort

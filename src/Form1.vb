@@ -182,11 +182,11 @@ Partial Public Class Form1
                 senddatacheck.Checked = False
             End Try
         End If
-        Timer1.Enabled = True
+        beacontimer.Enabled = True
         ' The setting is in minutes, so 3 gives 3 * 60 * 1000 = 180000 ms. A stored 0 or less
         ' makes the Timer.Interval setter throw.
-        Timer1.Interval = beacontime * 60 * 1000
-        Timer1.Start()
+        beacontimer.Interval = beacontime * 60 * 1000
+        beacontimer.Start()
         timeouttimer.Interval = timeout * 60 * 1000
 
     End Sub
@@ -742,14 +742,14 @@ Partial Public Class Form1
                     If options.speechenable.Checked Then
                         ' The beacon timer is stopped while the external line holds the key. Start
                         ' on release begins a full new interval.
-                        Timer1.Stop()
+                        beacontimer.Stop()
                     End If
                 Else
 
                     PTTUP()
                     flag = False
                     If options.speechenable.Checked Then
-                        Timer1.Start()
+                        beacontimer.Start()
                     End If
                 End If
             End If
@@ -762,14 +762,14 @@ Partial Public Class Form1
                     spvoice.SpeakAsyncCancelAll()
                     ffsklabel.Enabled = False
                     If options.speechenable.Checked Then
-                        Timer1.Stop()
+                        beacontimer.Stop()
                     End If
                 Else
 
                     PTTUP()
                     flag = False
                     If options.speechenable.Checked Then
-                        Timer1.Start()
+                        beacontimer.Start()
                     End If
                 End If
             End If
@@ -896,7 +896,7 @@ Partial Public Class Form1
         Return (hour & ":" & min & ":" & secs)
     End Function
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles beacontimer.Tick
         If speechenabled = True Then
             saygps()
         End If
@@ -962,7 +962,7 @@ Partial Public Class Form1
         ffsklabel.Enabled = False
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles speakbtn.Click
         saygps()
     End Sub
 

@@ -12,10 +12,10 @@ Public Class options
             ' swallowed, so the old beacon time stays. The accepted range is 1 to 60 minutes.
             If beacontime.Text >= 1 And beacontime.Text <= 60 Then
                 Form1.beacontime = beacontime.Text
-                Form1.Timer1.Stop()
+                Form1.beacontimer.Stop()
                 ' Minutes become milliseconds, so 5 minutes gives 5 * 60 * 1000 = 300000.
-                Form1.Timer1.Interval = Form1.beacontime * 60 * 1000
-                Form1.Timer1.Start()
+                Form1.beacontimer.Interval = Form1.beacontime * 60 * 1000
+                Form1.beacontimer.Start()
 
             End If
         Catch ex As Exception

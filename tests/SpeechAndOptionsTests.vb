@@ -17,7 +17,7 @@ Public Class SpeechAndOptionsTests
                     WaitUntil(Function() form.latitude.Text <> "", 3000)
                     output = StandardErrorOf(
                         Sub()
-                            form.Button1.PerformClick()
+                            form.speakbtn.PerformClick()
                             Assert.True(form.txlabel.Enabled)
                             Assert.True(form.beaconlbl.Enabled)
                             Assert.True(WaitUntil(Function() Not form.beaconlbl.Enabled))
@@ -39,7 +39,7 @@ Public Class SpeechAndOptionsTests
         Run(Sub()
                 Dim form As Form1 = StartForm1()
                 Form1.beacontext = "base one"
-                form.Button1.PerformClick()
+                form.speakbtn.PerformClick()
                 ReleasePtt(form)
                 Assert.True(form.txlabel.Enabled)
                 Assert.True(WaitUntil(Function() Not form.txlabel.Enabled))
@@ -53,7 +53,7 @@ Public Class SpeechAndOptionsTests
                 Form1.beacontext = "base one"
                 Form1.pttactive = True
                 PressPtt(form)
-                Dim output As String = StandardErrorOf(Sub() form.Button1.PerformClick())
+                Dim output As String = StandardErrorOf(Sub() form.speakbtn.PerformClick())
                 Assert.DoesNotContain("espeak-ng", output)
                 Assert.False(form.beaconlbl.Enabled)
                 ReleasePtt(form)
@@ -66,7 +66,7 @@ Public Class SpeechAndOptionsTests
         Run(Sub()
                 Dim form As Form1 = StartForm1()
                 Form1.beacontext = "base one"
-                form.Timer1.Interval = 100
+                form.beacontimer.Interval = 100
                 Assert.DoesNotContain("espeak-ng", StandardErrorOf(Sub() Pump(400)))
                 Form1.speechenabled = True
                 Assert.Contains("espeak-ng:  base one", StandardErrorOf(Sub() WaitUntil(Function() form.beaconlbl.Enabled)))
@@ -110,11 +110,11 @@ Public Class SpeechAndOptionsTests
                     Assert.Equal("COM4", form.gpsserialport.PortName)
                     form.gpsserialport.Close()
                 End Using
-                Assert.Equal(300000, form.Timer1.Interval)
+                Assert.Equal(300000, form.beacontimer.Interval)
                 Assert.Equal(120000, form.timeouttimer.Interval)
 
                 form = StartForm1(keepSettings:=True)
-                Assert.Equal(300000, form.Timer1.Interval)
+                Assert.Equal(300000, form.beacontimer.Interval)
                 Assert.Equal(120000, form.timeouttimer.Interval)
                 Assert.Equal("True,5,True,base one,2,False,4,True,ID42", OpenOptions(form, Sub(o) o.Cancel_Button.PerformClick()))
             End Sub)
@@ -152,7 +152,7 @@ Public Class SpeechAndOptionsTests
                                           o.OK_Button.PerformClick()
                                       End Sub)
                     Assert.Equal(3, Form1.beacontime)
-                    Assert.Equal(180000, form.Timer1.Interval)
+                    Assert.Equal(180000, form.beacontimer.Interval)
                     Assert.Equal(10, Form1.timeout)
                     Assert.Equal(600000, form.timeouttimer.Interval)
                 Next
@@ -172,7 +172,7 @@ Public Class SpeechAndOptionsTests
                                   End Sub)
                 Assert.False(Form1.speechenabled)
                 Assert.Equal("", Form1.beacontext)
-                Assert.Equal(180000, form.Timer1.Interval)
+                Assert.Equal(180000, form.beacontimer.Interval)
                 Assert.Equal(600000, form.timeouttimer.Interval)
                 Assert.Equal("3", GetSetting("SRM9000", "main", "beacontime", ""))
             End Sub)
