@@ -56,7 +56,7 @@ Partial Public Class Form1
     ''' True while the external PTT line on the output port is asserted. The speech-completed
     ''' handler then neither sends FFSK nor releases the transmitter.
     ''' </summary>
-    Public Shared flag As Boolean
+    Public Shared externalptt As Boolean
     Public Shared degrees As Double
     Public Shared minutes As Double
     Public Shared seconds As Double
@@ -100,7 +100,7 @@ Partial Public Class Form1
         gpslblback = Me.gpslbl.BackColor
         pttbackcolour = pttbutton.BackColor
         nobeacon = False
-        flag = False
+        externalptt = False
         ffsklabel.Enabled = False
         'Load the user settings
 
@@ -734,9 +734,9 @@ Partial Public Class Form1
                 If outputserialport.CtsHolding Then
 
                     PTTDOWN()
-                    ' flag must be set before cancelling speech. Cancelling raises SpeakCompleted,
+                    ' externalptt must be set before cancelling speech. Cancelling raises SpeakCompleted,
                     ' which would otherwise send FFSK and release the transmitter just keyed.
-                    flag = True
+                    externalptt = True
                     spvoice.SpeakAsyncCancelAll()
                     ffsklabel.Enabled = False
                     If options.speechenable.Checked Then
@@ -747,7 +747,7 @@ Partial Public Class Form1
                 Else
 
                     PTTUP()
-                    flag = False
+                    externalptt = False
                     If options.speechenable.Checked Then
                         beacontimer.Start()
                     End If
@@ -758,7 +758,7 @@ Partial Public Class Form1
                 If outputserialport.DsrHolding Then
 
                     PTTDOWN()
-                    flag = True
+                    externalptt = True
                     spvoice.SpeakAsyncCancelAll()
                     ffsklabel.Enabled = False
                     If options.speechenable.Checked Then
@@ -767,7 +767,7 @@ Partial Public Class Form1
                 Else
 
                     PTTUP()
-                    flag = False
+                    externalptt = False
                     If options.speechenable.Checked Then
                         beacontimer.Start()
                     End If
@@ -952,11 +952,11 @@ Partial Public Class Form1
         beaconlbl.Enabled = False
         ' FFSK is sent while still keyed, before the release below, and never while the external
         ' line holds the key.
-        If options.ffskenabled.Checked And flag = False Then
+        If options.ffskenabled.Checked And externalptt = False Then
             sendffsk()
 
         End If
-        If flag = False Then
+        If externalptt = False Then
             PTTUP()
         End If
         ffsklabel.Enabled = False
