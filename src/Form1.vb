@@ -166,8 +166,8 @@ Partial Public Class Form1
         radiocom.Text = CStr(radiocomport)
         outcombox.Text = CStr(outputcomport)
         SetupOptions.ComPort = Convert.ToInt16(radiocomport)
-        SetupOptions.RadioMode = 0
-        SetupOptions.DebugMode = 1
+        SetupOptions.RadioMode = PMR
+        SetupOptions.DebugMode = DEBUG_ON
 
         'Set Callback
         StartMap27Dll()
@@ -213,7 +213,7 @@ Partial Public Class Form1
             statusupdate(msg)
         End If
 
-        If SetupOptions.DebugMode = 1 Then
+        If SetupOptions.DebugMode = DEBUG_ON Then
 
             len = msg(0)
             For i = 0 To len
@@ -226,7 +226,7 @@ Partial Public Class Form1
         If msg(1) = 8 Then
             If msg(2) = 0 Then
                 SerialLink = False
-                If SetupOptions.RadioMode = 1 Then
+                If SetupOptions.RadioMode = TRUNK Then
                     msg(0) = 2
                     msg(1) = &HB0
                     msg(2) = 1
@@ -295,7 +295,7 @@ Partial Public Class Form1
         If SerialLink Then
             MessageBox.Show("Cannot send Message." & vbCrLf & "No serial link with radio." & vbCrLf & vbCrLf & " - Check correct COM Port Selected." & vbCrLf & " - Check serial cable between PC and Radio." & vbCrLf & " - Check Radio is switched on." & vbCrLf & vbCrLf, "Warning")
         Else
-            If SetupOptions.DebugMode = 1 Then
+            If SetupOptions.DebugMode = DEBUG_ON Then
                 len = message(0)
                 For i = 0 To len
                     str = str & " " & message(i).ToString("X2")
@@ -661,8 +661,8 @@ Partial Public Class Form1
 
         End Try
         SetupOptions.ComPort = radiocomport
-        SetupOptions.RadioMode = 0
-        SetupOptions.DebugMode = 1
+        SetupOptions.RadioMode = PMR
+        SetupOptions.DebugMode = DEBUG_ON
         result = SETCALLBACK(0, AddressOf IncomingHandler)
         StartMap27Dll()
         SaveSetting("SRM9000", "main", "radiocomport", CStr(radiocomport))

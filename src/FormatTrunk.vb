@@ -35,7 +35,7 @@ Module FormatTrunk
 
         ' Work out correct IBI based on destination Ident
         ' Assume all messages are to PMR Radios using PMR Prefix
-        If OwnFleetSize = 1 Then
+        If OwnFleetSize = LARGE_FLEET Then
             Prefix = OwnPrefix                                          ' Large Fleet
             Destination = CInt(MsgParams.Destination)
             If (Destination >= 200) And (Destination <= 899) Then
@@ -145,7 +145,7 @@ Module FormatTrunk
                 MSB = MessagePkt(3)
                 LSB = MessagePkt(4)
                 ' Work out correct destination
-                If OwnFleetSize = 1 Then
+                If OwnFleetSize = LARGE_FLEET Then
                     NewIBI = (MSB * 256) + LSB - OwnIBI + 200
                 Else : NewIBI = ((MSB * 256) + LSB - OwnIBI + 20)
                 End If
@@ -165,7 +165,7 @@ Module FormatTrunk
                 MSB = MessagePkt(3)
                 LSB = MessagePkt(4)
                 ' Work out correct destination
-                If OwnFleetSize = 1 Then
+                If OwnFleetSize = LARGE_FLEET Then
                     NewIBI = (MSB * 256) + LSB - OwnIBI + 200
                 Else : NewIBI = ((MSB * 256) + LSB - OwnIBI + 20)
                 End If
@@ -218,7 +218,7 @@ Module FormatTrunk
                 MSB = MessagePkt(3)
                 LSB = MessagePkt(4)
                 ' Work out correct destination
-                If OwnFleetSize = 1 Then
+                If OwnFleetSize = LARGE_FLEET Then
                     NewIBI = (MSB * 256) + LSB - OwnIBI + 200
                 Else : NewIBI = ((MSB * 256) + LSB - OwnIBI + 20)
                 End If
@@ -254,7 +254,7 @@ Module FormatTrunk
                 MSB = MessagePkt(3)
                 LSB = MessagePkt(4)
                 ' Work out correct destination
-                If OwnFleetSize = 1 Then
+                If OwnFleetSize = LARGE_FLEET Then
                     NewIBI = (MSB * 256) + LSB - OwnIBI + 200
                 Else : NewIBI = ((MSB * 256) + LSB - OwnIBI + 20)
                 End If
@@ -358,10 +358,10 @@ Module FormatTrunk
                 MsgParams.Message = ""
 
 
-            Case &H0
-                If MessagePkt(2) = &HB2 Then
+            Case CMD_SRM9000_SERIAL
+                If MessagePkt(2) = CMD_DATA_SEND_ACK Then
                     Countnum = "Message Delivered"
-                ElseIf MessagePkt(2) = &HC7 Then
+                ElseIf MessagePkt(2) = CMD_ERROR_REPORT Then
                     Select Case MessagePkt(3)
                         Case 0
                             Countnum = "Error: Unknown command byte"
