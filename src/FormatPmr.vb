@@ -15,19 +15,19 @@ Module FormatPmr
     Public Function SerialTxPmrFormat(ByVal MsgParams As [Global].TXMESSAGEPARAMETERS) As Byte()
         Dim Buffer(256) As Byte
         Dim MyEncoder As New System.Text.ASCIIEncoding()
-        Dim Count As Integer
+        Dim LSB As Integer
         Dim Length As Integer
-        Dim Divisor As Integer
+        Dim MSB As Integer
 
         Buffer(0) = &H0                             'Enable
         Buffer(1) = &H0                             'Enable
         Buffer(2) = CMD_SEND_PMR_DATA               '&HB3
 
         ' Destination Address
-        Divisor = CInt(MsgParams.Destination) >> 8    ' High Byte
-        Buffer(3) = CByte(Divisor)
-        Count = CInt(MsgParams.Destination) Mod 256   ' Integer Modulus
-        Buffer(4) = CByte(Count)
+        MSB = CInt(MsgParams.Destination) >> 8    ' High Byte
+        Buffer(3) = CByte(MSB)
+        LSB = CInt(MsgParams.Destination) Mod 256   ' Low Byte
+        Buffer(4) = CByte(LSB)
 
 
         If MsgParams.MessageFormat = "STA" Then

@@ -127,7 +127,7 @@ Module FormatTrunk
     ' UNPACKS DATA FROM SRM9000 SERIAL FORMAT TO FORMAT REQUIRED BY USER
     Public Function SerialRxTrunkFormat(ByVal MessagePkt() As Byte) As [Global].TXMESSAGEPARAMETERS
         Dim PacketLength As Integer = MessagePkt(0)
-        Dim Countnum As String = ""
+        Dim ResultText As String = ""
         Dim MyEncoder As New System.Text.ASCIIEncoding()
         Dim Data(30) As Byte
         Dim Count As Integer, MSB As Integer, LSB As Integer, Num As Integer
@@ -229,17 +229,17 @@ Module FormatTrunk
                 End If
 
                 If Count = &H1 Then
-                    Countnum = "Called Unit Ringing"
+                    ResultText = "Called Unit Ringing"
                 ElseIf Count = &H2 Then
-                    Countnum = "Call Queued - System Busy"
+                    ResultText = "Call Queued - System Busy"
                 ElseIf Count = &HA Then
-                    Countnum = "Called Unit Engaged"
+                    ResultText = "Called Unit Engaged"
                 ElseIf Count = &H26 Then
-                    Countnum = "Called Unit Diverted"
+                    ResultText = "Called Unit Diverted"
                 ElseIf Count = &H22 Then
-                    Countnum = "TSC doesnt support Data"
+                    ResultText = "TSC doesnt support Data"
                 Else
-                    Countnum = "Call Queued - Reason Unknown"
+                    ResultText = "Call Queued - Reason Unknown"
                 End If
 
                 MsgParams.Destination = CStr(NewIBI)
@@ -247,7 +247,7 @@ Module FormatTrunk
                 MsgParams.AlertTone = ""
                 MsgParams.JobNumber = ""
                 MsgParams.Status = ""
-                MsgParams.Message = Countnum
+                MsgParams.Message = ResultText
 
             Case CMD_ACK_NEGATIVE, CMD_SETUP_PROGRESS_NEG   ' 224,228
                 Num = MessagePkt(2)                             '   Sender
@@ -266,25 +266,25 @@ Module FormatTrunk
 
                 Select Case Count - &H3
                     Case 0
-                        Countnum = "Call Failed - Invalid Call"
+                        ResultText = "Call Failed - Invalid Call"
                     Case 1
-                        Countnum = "Called Radio Out Of Reach"
+                        ResultText = "Called Radio Out Of Reach"
                     Case 3
-                        Countnum = "Called Unit Diverted"
+                        ResultText = "Called Unit Diverted"
                     Case 4
-                        Countnum = "Emergency Call - Please Wait"
+                        ResultText = "Emergency Call - Please Wait"
                     Case 5
-                        Countnum = "Transaction Aborted"
+                        ResultText = "Transaction Aborted"
                     Case 8
-                        Countnum = "Call Failed - System Overload"
+                        ResultText = "Call Failed - System Overload"
                     Case 9
-                        Countnum = "Called Unit Engaged"
+                        ResultText = "Called Unit Engaged"
                     Case 11
-                        Countnum = "Called Radio Diverted to Unknown Address"
+                        ResultText = "Called Radio Diverted to Unknown Address"
                     Case 19
-                        Countnum = "Called Radio Diverted to Unknown Group"
+                        ResultText = "Called Radio Diverted to Unknown Group"
                     Case Else
-                        Countnum = "Call Failed"
+                        ResultText = "Call Failed"
                 End Select
 
                 MsgParams.Destination = CStr(NewIBI)
@@ -292,7 +292,7 @@ Module FormatTrunk
                 MsgParams.AlertTone = ""
                 MsgParams.JobNumber = ""
                 msgparams.Status = ""
-                MsgParams.Message = Countnum
+                MsgParams.Message = ResultText
 
             Case CMD_CALL_CLEARED, CMD_END_NPD_CALL     ' 166,134
                 MsgParams.Destination = ""
@@ -360,19 +360,19 @@ Module FormatTrunk
 
             Case CMD_SRM9000_SERIAL
                 If MessagePkt(2) = CMD_DATA_SEND_ACK Then
-                    Countnum = "Message Delivered"
+                    ResultText = "Message Delivered"
                 ElseIf MessagePkt(2) = CMD_ERROR_REPORT Then
                     Select Case MessagePkt(3)
                         Case 0
-                            Countnum = "Error: Unknown command byte"
+                            ResultText = "Error: Unknown command byte"
                         Case 1
-                            Countnum = "Error: Unable to execute. Invalid parameter or radio busy"
+                            ResultText = "Error: Unable to execute. Invalid parameter or radio busy"
                         Case 2
-                            Countnum = "Error: Bad length"
+                            ResultText = "Error: Bad length"
                         Case 3, 4, 5, 6, 7, 8, 9
-                            Countnum = "Error: Cannot Transmit"
+                            ResultText = "Error: Cannot Transmit"
                         Case 10
-                            Countnum = "No acknowledge from called radio"
+                            ResultText = "No acknowledge from called radio"
                     End Select
                 End If
                 MsgParams.Destination = CStr(NewIBI)
@@ -380,7 +380,7 @@ Module FormatTrunk
                 MsgParams.AlertTone = ""
                 MsgParams.JobNumber = ""
                 MsgParams.Status = ""
-                MsgParams.Message = Countnum
+                MsgParams.Message = ResultText
 
         End Select
 
