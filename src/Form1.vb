@@ -88,7 +88,6 @@ Partial Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim resp(100) As Byte
         
         Try
             ' Starts from a closed GPS port so the IsOpen test below reflects only what this load
@@ -335,7 +334,6 @@ Partial Public Class Form1
     ''' suppresses beacons until PTTUP.
     ''' </summary>
     Private Sub PTTDOWN()
-        Dim len As Integer
         Dim msgPtr As IntPtr
         Dim returnVal As Byte
         Dim resp(8) As Byte
@@ -365,7 +363,6 @@ Partial Public Class Form1
     ''' cannot cut a spoken beacon short. Callers that must always unkey clear beaconlbl first.
     ''' </summary>
     Private Sub PTTUP()
-        Dim len As Integer
         Dim msgPtr As IntPtr
         Dim returnVal As Byte
         Dim resp(8) As Byte
@@ -540,7 +537,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub monitorbtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles monitorbtn.Click
-        Dim len As Integer
         Dim msgPtr As IntPtr
         Dim returnVal As Byte
         Dim resp(8) As Byte
@@ -568,7 +564,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub upbtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles upbtn.Click
-        Dim len As Integer
         Dim msgPtr As IntPtr
         Dim returnVal As Byte
         Dim resp(8) As Byte
@@ -586,7 +581,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub downbtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles downbtn.Click
-        Dim len As Integer
         Dim msgPtr As IntPtr
         Dim returnVal As Byte
         Dim resp(8) As Byte
@@ -609,7 +603,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub volup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles volup.Click
-        Dim len As Integer
         Dim msgPtr As IntPtr
         Dim returnVal As Byte
         Dim resp(8) As Byte
@@ -628,7 +621,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub voldn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles voldn.Click
-        Dim len As Integer
         Dim msgPtr As IntPtr
         Dim returnVal As Byte
         Dim resp(8) As Byte
@@ -651,13 +643,12 @@ Partial Public Class Form1
     End Sub
 
     Private Sub setbtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles setbtn.Click
-        Dim str As String
         Dim result As Byte
         Try
             ' If the text does not convert, the previous port number is kept, saved and written
             ' back to the box.
             radiocomport = Convert.ToInt16(radiocom.Text)
-        Catch ex As exception
+        Catch ex As Exception
 
         End Try
         SetupOptions.ComPort = radiocomport
@@ -675,7 +666,6 @@ Partial Public Class Form1
 
 
     Private Sub setoutputcom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles setoutputcom.Click
-        Dim str As String
 
         Try
             outputcomport = Convert.ToInt16(outcombox.Text)
@@ -695,7 +685,7 @@ Partial Public Class Form1
             If senddatacheck.Checked = False Then
                 outputserialport.Close()
             End If
-        Catch ex As exception
+        Catch ex As Exception
             MsgBox(("Can't open output com port"), MsgBoxStyle.OkOnly)
             senddatacheck.Checked = False
 
@@ -784,7 +774,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub rfpower_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rfpower.Click
-        Dim len As Integer
         Dim msgPtr As IntPtr
         Dim returnVal As Byte
         Dim resp(8) As Byte

@@ -60,7 +60,6 @@ Module FormatPmr
     Public Function SerialRxPmrFormat(ByVal MessagePkt() As Byte) As [Global].TXMESSAGEPARAMETERS
         Dim PacketLength As Integer = MessagePkt(0)
         Dim MyEncoder As New System.Text.ASCIIEncoding()
-        Dim Data(30) As Byte
         Dim Count As Integer, MSB As Integer, LSB As Integer
         Dim MsgParams As New [Global].TXMESSAGEPARAMETERS()
 

@@ -129,11 +129,10 @@ Module FormatTrunk
         Dim PacketLength As Integer = MessagePkt(0)
         Dim ResultText As String = ""
         Dim MyEncoder As New System.Text.ASCIIEncoding()
-        Dim Data(30) As Byte
         Dim Count As Integer, MSB As Integer, LSB As Integer, Num As Integer
         Dim NoOfDataBytes As Integer, NoOfEnumBytes As Integer, Ptr As Integer
         Dim FleetSize As String, temp(7) As String
-        Dim NewOwnIdent As Integer, NewIBI As Integer, TransFlags As Byte
+        Dim NewIBI As Integer, TransFlags As Byte
 
         Dim MsgParams As New [Global].TXMESSAGEPARAMETERS()
         Dim FormatType As Byte = MessagePkt(1)
@@ -291,7 +290,7 @@ Module FormatTrunk
                 MsgParams.MessageFormat = "ACKN"
                 MsgParams.AlertTone = ""
                 MsgParams.JobNumber = ""
-                msgparams.Status = ""
+                MsgParams.Status = ""
                 MsgParams.Message = ResultText
 
             Case CMD_CALL_CLEARED, CMD_END_NPD_CALL     ' 166,134
