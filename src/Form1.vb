@@ -877,11 +877,9 @@ Partial Public Class Form1
     ''' the shared hour, min and secs used for the spoken time.
     ''' </summary>
     Function convert_time(ByVal normaltime As String)
-        Dim str As String
-        str = normaltime
-        hour = Mid(str, 1, 2)
-        min = Mid(str, 3, 2)
-        secs = Mid(str, 5, 2)
+        hour = Mid(normaltime, 1, 2)
+        min = Mid(normaltime, 3, 2)
+        secs = Mid(normaltime, 5, 2)
         Return (hour & ":" & min & ":" & secs)
     End Function
 
