@@ -883,7 +883,7 @@ Partial Public Class Form1
         Return (hour & ":" & min & ":" & secs)
     End Function
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles beacontimer.Tick
+    Private Sub beacontimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles beacontimer.Tick
         If speechenabled = True Then
             saygps()
         End If
@@ -949,7 +949,7 @@ Partial Public Class Form1
         ffsklabel.Enabled = False
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles speakbtn.Click
+    Private Sub speakbtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles speakbtn.Click
         saygps()
     End Sub
 
